@@ -1030,9 +1030,9 @@ namespace Sample03
 		float m_DA5;
         private void btngetdip_Click(object sender, EventArgs e)
         {
-           byte sw = 0;
+           UInt16 sw = 0;
            if (this.hcard != INVALID_HANDLE_VALUE) {
-				PMDK.pmdk_dip_switch_get(hcard, ref sw);
+				PMDK.pmdk_dip_switch_get(hcard, out sw);
 				txtdipswitch.Text = sw.ToString();
            }
         }
@@ -1106,7 +1106,7 @@ namespace Sample03
 			// error from ID 15.
 			for( i=0; i<16; ++i)
 			{
-				if( ( ret = PMDK.pmdk_open( i, ref hcard ) ) == PMDK_ERROR_SUCCESS )
+				if( ( ret = PMDK.pmdk_open( i, out hcard ) ) == PMDK_ERROR_SUCCESS )
 				{
 					break;
 				}

@@ -342,7 +342,7 @@ Public Structure _DA
     End Sub
 
 #Region "Close Form"
-    Private Sub Form1_Close(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs)
+    Private Sub Form1_Close(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
         PMDK.pmdk_cpld_offset_write(hcard, 22, 0)
         m_stop = 1
 

@@ -44,4 +44,13 @@ Namespace My
             End Get
         End Property
     End Class
+
+    <Global.Microsoft.VisualBasic.HideModuleNameAttribute()> _
+    Friend Module MySettingsProperty
+        Friend ReadOnly Property Settings() As Global.Sample04.My.MySettings
+            Get
+                Return Global.Sample04.My.MySettings.Default
+            End Get
+        End Property
+    End Module
 End Namespace
