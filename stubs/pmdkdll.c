@@ -64,7 +64,7 @@ static void raise_event(int16_t code)
     pthread_cond_broadcast(&card.cond);
 }
 
-static void *timer(void *arg)
+static void *timer(void *unused)
 {
     struct timespec period = { 0, 100 * 1000 * 1000 };
     pthread_mutex_lock(&card.lock);
@@ -76,7 +76,7 @@ static void *timer(void *arg)
     }
     card.timer_running = 0;
     pthread_mutex_unlock(&card.lock);
-    return arg;
+    return unused;
 }
 
 int16_t pmdk_open(uint16_t id, void **pHandle)
