@@ -14,15 +14,24 @@ public class Form1Tests : IDisposable
     Form1 form;
     string message;
 
-    void Start()
+    // Load switches the card's interrupt on. Tests that don't watch it switch it off again: the
+    // worker thread writes the boxes from its own thread, and Mono's drawing is not safe against
+    // this thread doing the same at once.
+    void Start(bool interrupt = false)
     {
         form = new Form1();
         form.Show();
+        if (interrupt) return;
+        PMDK.pmdk_cpld_offset_write(Card, 0x16, 0);
+        Thread.Sleep(300);
     }
 
     public void Dispose()
     {
         if (form != null && !form.IsDisposed) form.Close();
+        // Finalizers free drawing objects; under Mono they must not run while the next test draws.
+        GC.Collect();
+        GC.WaitForPendingFinalizers();
         Environment.SetEnvironmentVariable("PMDK_CARD_ID", null);
         Environment.SetEnvironmentVariable("PMDK_PLD_VERSION", null);
     }
@@ -34,14 +43,11 @@ public class Form1Tests : IDisposable
     ushort Word(uint offset) { ushort v; PMDK.pmdk_dpram_offset_read(Card, offset, out v); return v; }
     uint Dword(uint offset) { uint v; PMDK.pmdk_dpram_offset_read_U32(Card, offset, out v); return v; }
 
-    // Waits, pumping messages, until the box shows the wanted text or five seconds pass.
+    // Waits until the box shows the wanted text or five seconds pass.
     bool Until(string name, Func<string, bool> wanted)
     {
         for (var end = DateTime.Now.AddSeconds(5); DateTime.Now < end; Thread.Sleep(20))
-        {
-            Application.DoEvents();
             if (wanted(Find(name).Text)) return true;
-        }
         return false;
     }
 
@@ -69,7 +75,7 @@ public class Form1Tests : IDisposable
     public void StartOpensCardShowsPldVersionAndEnablesInterrupt()
     {
         Environment.SetEnvironmentVariable("PMDK_PLD_VERSION", "0x23");
-        Start();
+        Start(true);
         ushort irq;
         Assert.Equal(0, PMDK.pmdk_cpld_offset_read(Card, 0x16, out irq));
         Assert.Equal(0x81, irq);
@@ -80,7 +86,7 @@ public class Form1Tests : IDisposable
     public void NoCardShowsOpenFailedMessageAndClosesCleanly()
     {
         Environment.SetEnvironmentVariable("PMDK_CARD_ID", "16");
-        CloseMessageOf(Start);
+        CloseMessageOf(() => Start());
         Assert.Equal("pmdk_open() failed! Please check CardID.", message);
         form.Close();
         Assert.True(form.IsDisposed);
@@ -98,7 +104,7 @@ public class Form1Tests : IDisposable
     [Fact]
     public void InterruptMonitorCountsAndShowsPositionsSigned()
     {
-        Start();
+        Start(true);
         PMDK.pmdk_dpram_offset_write_U32(Card, 0x300, 0xFFFFFFFF);
         PMDK.pmdk_dpram_offset_write(Card, 0x334, 0x0000);
         PMDK.pmdk_dpram_offset_write(Card, 0x336, 0x0001);
@@ -201,7 +207,7 @@ public class Form1Tests : IDisposable
     [Fact]
     public void CloseDisablesInterruptClosesCardAndStopsWorker()
     {
-        Start();
+        Start(true);
         Assert.True(Until("txtIntCount", t => t != ""));
         var count = Find("txtIntCount");
         var card = Card;

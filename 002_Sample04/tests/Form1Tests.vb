@@ -7,13 +7,22 @@ Public Class Form1Tests
     Private form As Sample04.Form1
     Private message As String
 
-    Private Sub Start()
+    ' Load switches the card's interrupt on. Tests that don't watch it switch it off again: the
+    ' worker thread writes the boxes from its own thread, and Mono's drawing is not safe against
+    ' this thread doing the same at once.
+    Private Sub Start(Optional interrupt As Boolean = False)
         form = New Sample04.Form1()
         form.Show()
+        If interrupt Then Return
+        PMDK.pmdk_cpld_offset_write(Card, &H16, 0)
+        Thread.Sleep(300)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         If form IsNot Nothing AndAlso Not form.IsDisposed Then form.Close()
+        ' Finalizers free drawing objects; under Mono they must not run while the next test draws.
+        GC.Collect()
+        GC.WaitForPendingFinalizers()
         Environment.SetEnvironmentVariable("PMDK_CARD_ID", Nothing)
         Environment.SetEnvironmentVariable("PMDK_PLD_VERSION", Nothing)
     End Sub
@@ -48,11 +57,10 @@ Public Class Form1Tests
         Return v
     End Function
 
-    ' Waits, pumping messages, until the box shows the wanted text or five seconds pass.
+    ' Waits until the box shows the wanted text or five seconds pass.
     Private Function Until(name As String, wanted As Func(Of String, Boolean)) As Boolean
         Dim finish = DateTime.Now.AddSeconds(5)
         While DateTime.Now < finish
-            Application.DoEvents()
             If wanted(Find(name).Text) Then Return True
             Thread.Sleep(20)
         End While
@@ -81,7 +89,7 @@ Public Class Form1Tests
     <Fact>
     Public Sub StartOpensCardShowsPldVersionAndEnablesInterrupt()
         Environment.SetEnvironmentVariable("PMDK_PLD_VERSION", "0x23")
-        Start()
+        Start(True)
         Dim irq As UShort
         Assert.Equal(0S, PMDK.pmdk_cpld_offset_read(Card, &H16, irq))
         Assert.Equal(&H81US, irq)
@@ -91,7 +99,7 @@ Public Class Form1Tests
     <Fact>
     Public Sub NoCardShowsOpenFailedMessageAndClosesCleanly()
         Environment.SetEnvironmentVariable("PMDK_CARD_ID", "16")
-        CloseMessageOf(AddressOf Start)
+        CloseMessageOf(Sub() Start())
         Assert.Equal("pmdk_open() failed! Please check CardID.", message)
         form.Close()
         Assert.True(form.IsDisposed)
@@ -107,7 +115,7 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub InterruptMonitorCountsAndShowsPositionsSigned()
-        Start()
+        Start(True)
         PMDK.pmdk_dpram_offset_write_U32(Card, &H300, &HFFFFFFFFUI)
         PMDK.pmdk_dpram_offset_write(Card, &H334, 0)
         PMDK.pmdk_dpram_offset_write(Card, &H336, 1)
@@ -208,7 +216,7 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub CloseDisablesInterruptClosesCardAndStopsWorker()
-        Start()
+        Start(True)
         Assert.True(Until("txtIntCount", Function(t) t <> ""))
         Dim count = Find("txtIntCount")
         Dim cardHandle = Card
