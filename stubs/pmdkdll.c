@@ -8,7 +8,7 @@
  *   PMDK_CARD_ID      the DIP-switch card ID (default 0; outside 0 to 15 means no card)
  *   PMDK_PLD_VERSION  the PLD version word (default 0x10)
  * While CPLD offset 0x16 holds 0x81 the card raises a timer interrupt, code 0x3001, every
- * 100 ms. The DSP's commands are not simulated.
+ * 500 ms. The DSP's commands are not simulated.
  */
 #include <pthread.h>
 #include <stdint.h>
@@ -66,7 +66,7 @@ static void raise_event(int16_t code)
 
 static void *timer(void *unused)
 {
-    struct timespec period = { 0, 100 * 1000 * 1000 };
+    struct timespec period = { 0, 500 * 1000 * 1000 };
     pthread_mutex_lock(&card.lock);
     while (card.open && card.cpld[CPLD_INT] == INT_ENABLE) {
         pthread_mutex_unlock(&card.lock);

@@ -14,21 +14,30 @@ public class Form1Tests : IDisposable
     Form1 form;
     string message;
 
-    // Load switches the card's interrupt on. Tests that don't watch it switch it off again: the
-    // worker thread writes the boxes from its own thread, and Mono's drawing is not safe against
-    // this thread doing the same at once.
-    void Start(bool interrupt = false)
+    // Switches the card's interrupt off and lets the worker thread finish its last update: it
+    // writes the boxes from its own thread, and Mono's drawing is not safe against this thread
+    // drawing at the same time.
+    void Quiet()
     {
-        form = new Form1();
-        form.Show();
-        if (interrupt) return;
         PMDK.pmdk_cpld_offset_write(Card, 0x16, 0);
         Thread.Sleep(300);
     }
 
+    // Load switches the card's interrupt on; tests that don't watch it switch it off again.
+    void Start(bool interrupt = false)
+    {
+        form = new Form1();
+        form.Show();
+        if (!interrupt) Quiet();
+    }
+
     public void Dispose()
     {
-        if (form != null && !form.IsDisposed) form.Close();
+        if (form != null && !form.IsDisposed)
+        {
+            Quiet();
+            form.Close();
+        }
         // Finalizers free drawing objects; under Mono they must not run while the next test draws.
         GC.Collect();
         GC.WaitForPendingFinalizers();
@@ -210,7 +219,10 @@ public class Form1Tests : IDisposable
         Start(true);
         Assert.True(Until("txtIntCount", t => t != ""));
         var count = Find("txtIntCount");
+        var first = count.Text;
         var card = Card;
+        // Closes right after an interrupt, so the worker is not drawing meanwhile.
+        Assert.True(Until("txtIntCount", t => t != first));
         form.Close();
         var seen = count.Text;
         Thread.Sleep(400);

@@ -7,19 +7,26 @@ Public Class Form1Tests
     Private form As Sample04.Form1
     Private message As String
 
-    ' Load switches the card's interrupt on. Tests that don't watch it switch it off again: the
-    ' worker thread writes the boxes from its own thread, and Mono's drawing is not safe against
-    ' this thread doing the same at once.
-    Private Sub Start(Optional interrupt As Boolean = False)
-        form = New Sample04.Form1()
-        form.Show()
-        If interrupt Then Return
+    ' Switches the card's interrupt off and lets the worker thread finish its last update: it
+    ' writes the boxes from its own thread, and Mono's drawing is not safe against this thread
+    ' drawing at the same time.
+    Private Sub Quiet()
         PMDK.pmdk_cpld_offset_write(Card, &H16, 0)
         Thread.Sleep(300)
     End Sub
 
+    ' Load switches the card's interrupt on; tests that don't watch it switch it off again.
+    Private Sub Start(Optional interrupt As Boolean = False)
+        form = New Sample04.Form1()
+        form.Show()
+        If Not interrupt Then Quiet()
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
-        If form IsNot Nothing AndAlso Not form.IsDisposed Then form.Close()
+        If form IsNot Nothing AndAlso Not form.IsDisposed Then
+            Quiet()
+            form.Close()
+        End If
         ' Finalizers free drawing objects; under Mono they must not run while the next test draws.
         GC.Collect()
         GC.WaitForPendingFinalizers()
@@ -219,7 +226,10 @@ Public Class Form1Tests
         Start(True)
         Assert.True(Until("txtIntCount", Function(t) t <> ""))
         Dim count = Find("txtIntCount")
+        Dim first = count.Text
         Dim cardHandle = Card
+        ' Closes right after an interrupt, so the worker is not drawing meanwhile.
+        Assert.True(Until("txtIntCount", Function(t) t <> first))
         form.Close()
         Dim seen = count.Text
         Thread.Sleep(400)
