@@ -14,6 +14,13 @@ public class Form1Tests : IDisposable
     Form1 form;
     string message;
 
+    // Leaves the test runner's own threads out of WinForms: otherwise the first form makes its
+    // synchronization context theirs, and their work reaches the controls from other threads.
+    static Form1Tests()
+    {
+        WindowsFormsSynchronizationContext.AutoInstall = false;
+    }
+
     // Switches the card's interrupt off and lets the worker thread finish its last update: it
     // writes the boxes from its own thread, and Mono's drawing is not safe against this thread
     // drawing at the same time.

@@ -7,6 +7,12 @@ Public Class Form1Tests
     Private form As Sample04.Form1
     Private message As String
 
+    ' Leaves the test runner's own threads out of WinForms: otherwise the first form makes its
+    ' synchronization context theirs, and their work reaches the controls from other threads.
+    Shared Sub New()
+        WindowsFormsSynchronizationContext.AutoInstall = False
+    End Sub
+
     ' Switches the card's interrupt off and lets the worker thread finish its last update: it
     ' writes the boxes from its own thread, and Mono's drawing is not safe against this thread
     ' drawing at the same time.
