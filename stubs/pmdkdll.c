@@ -230,16 +230,19 @@ int16_t pmdk_subsystem_id_read(void *h, uint32_t *p)
     return PMDK_ERROR_SUCCESS;
 }
 
-int16_t pmdk_F32_to_U32(float f)
+/* The raw 32 bits of a float, as the DSP reads it from DPRAM, and back. */
+uint32_t pmdk_F32_to_U32(float f)
 {
-    (void)f;
-    return PMDK_ERROR_SUCCESS;
+    uint32_t d;
+    memcpy(&d, &f, sizeof d);
+    return d;
 }
 
-int16_t pmdk_U32_to_F32(uint32_t d)
+float pmdk_U32_to_F32(uint32_t d)
 {
-    (void)d;
-    return PMDK_ERROR_SUCCESS;
+    float f;
+    memcpy(&f, &d, sizeof f);
+    return f;
 }
 
 /* kernel32's WaitForSingleObject for the interrupt event: an auto-reset event. */

@@ -48,9 +48,9 @@ namespace PMDKDOTNET
         [DllImport("PMDKDLL.dll", SetLastError = true, CallingConvention = CallingConvention.StdCall)]
         public extern static Int16 pmdk_subsystem_id_read(IntPtr hCard, out UInt32 pSubSysID);
         [DllImport("PMDKDLL.dll", SetLastError = true, CallingConvention = CallingConvention.StdCall)]
-        public extern static Int16 pmdk_F32_to_U32(float fData);
+        public extern static UInt32 pmdk_F32_to_U32(float fData);
         [DllImport("PMDKDLL.dll", SetLastError = true, CallingConvention = CallingConvention.StdCall)]
-        public extern static Int16 pmdk_U32_to_F32(UInt32 dwData);
+        public extern static float pmdk_U32_to_F32(UInt32 dwData);
 
         public static byte[] AnsiString([In]string str)
         {

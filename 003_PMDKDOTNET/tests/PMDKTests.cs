@@ -34,8 +34,13 @@ public class PMDKTests
             PMDK.pmdk_subsystem_id_read(none, out d),
         };
         Assert.All(invalidHandle, r => Assert.Equal(-3, r));
-        Assert.Equal(0, PMDK.pmdk_F32_to_U32(1f));
-        Assert.Equal(0, PMDK.pmdk_U32_to_F32(0x3F800000));
+    }
+
+    [Fact]
+    public void FloatWordConversionsKeepAll32Bits()
+    {
+        Assert.Equal(0x3DCCCCCDu, PMDK.pmdk_F32_to_U32(0.1f));
+        Assert.Equal(0.1f, PMDK.pmdk_U32_to_F32(0x3DCCCCCD));
     }
 
     [Fact]
