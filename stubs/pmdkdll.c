@@ -98,7 +98,6 @@ int16_t pmdk_close(void *h)
     if (!valid(h)) return PMDK_ERROR_INVALID_HANDLE;
     pthread_mutex_lock(&card.lock);
     card.open = 0;
-    raise_event(0);
     pthread_mutex_unlock(&card.lock);
     return PMDK_ERROR_SUCCESS;
 }

@@ -1149,9 +1149,8 @@ namespace Sample03
 
 			while (m_stop == 0)
 			{
-				// Blocks with no timeout, so m_stop is only checked after an event arrives. A
-				// thread stuck here is ended by Abort in Form1_Close.
-				UInt32 ret = WaitForSingleObject(phEvent, INFINITE);
+				// Waits at most 100 ms, so m_stop is checked even when no event arrives.
+				UInt32 ret = WaitForSingleObject(phEvent, 100);
 
 				// Zero is WAIT_OBJECT_0. Any other result skips this pass and the loop waits
 				// again.
@@ -1164,8 +1163,11 @@ namespace Sample03
 					i = i + 1;
 					IntCount = i.ToString();
 					IntCode = string.Format("0x{0:X4}", data16);
-					txtIntCount.Text = IntCount;
-					txtIntCode.Text = IntCode;
+					// The boxes belong to the UI thread, so they are written there.
+					BeginInvoke((MethodInvoker)delegate {
+						txtIntCount.Text = IntCount;
+						txtIntCode.Text = IntCode;
+					});
 					// Every signalled event updates the count and code, but only
 					// Message_TIMER_UPDATE refreshes the LP/EP boxes.
 					switch (data16)
@@ -1203,31 +1205,33 @@ namespace Sample03
 				LP[i] = data32.I32_data;  
 			}
 
-			string LP0 = LP[0].ToString();
-			txtLP0.Text = LP0;
-			string LP1 = LP[1].ToString();
-			txtLP1.Text = LP1;
-			string LP2 = LP[2].ToString();
-			txtLP2.Text = LP2;
-			string LP3 = LP[3].ToString();
-			txtLP3.Text = LP3;
-			string LP4 = LP[4].ToString();
-			txtLP4.Text = LP4;
-			string LP5 = LP[5].ToString();
-			txtLP5.Text = LP5;
+			BeginInvoke((MethodInvoker)delegate {
+				string LP0 = LP[0].ToString();
+				txtLP0.Text = LP0;
+				string LP1 = LP[1].ToString();
+				txtLP1.Text = LP1;
+				string LP2 = LP[2].ToString();
+				txtLP2.Text = LP2;
+				string LP3 = LP[3].ToString();
+				txtLP3.Text = LP3;
+				string LP4 = LP[4].ToString();
+				txtLP4.Text = LP4;
+				string LP5 = LP[5].ToString();
+				txtLP5.Text = LP5;
 
-			string EP0 = EP[0].ToString();
-			txtEP0.Text = EP0;
-			string EP1 = EP[1].ToString();
-			txtEP1.Text = EP1;
-			string EP2 = EP[2].ToString();
-			txtEP2.Text = EP2;
-			string EP3 = EP[3].ToString();
-			txtEP3.Text = EP3;
-			string EP4 = EP[4].ToString();
-			txtEP4.Text = EP4;
-			string EP5 = EP[5].ToString();
-			txtEP5.Text = EP5;
+				string EP0 = EP[0].ToString();
+				txtEP0.Text = EP0;
+				string EP1 = EP[1].ToString();
+				txtEP1.Text = EP1;
+				string EP2 = EP[2].ToString();
+				txtEP2.Text = EP2;
+				string EP3 = EP[3].ToString();
+				txtEP3.Text = EP3;
+				string EP4 = EP[4].ToString();
+				txtEP4.Text = EP4;
+				string EP5 = EP[5].ToString();
+				txtEP5.Text = EP5;
+			});
 		}
 		private void Form1_Close(object sender, FormClosedEventArgs e)
 		{
@@ -1236,21 +1240,21 @@ namespace Sample03
 			PMDK.pmdk_cpld_offset_write(hcard, 0x16, 0x00);
 			// Lets the worker loop end after its current wait returns.
 			m_stop = 1;
+			// Cancel A Thread
+			if (PMDK_Run_Thread != null)
+			{
+				// Join after Abort makes sure the thread has ended before the card is closed, so
+				// it no longer reads through the handle or posts textbox writes.
+				PMDK_Run_Thread.Abort();
+				PMDK_Run_Thread.Join();
+				PMDK_Run_Thread = null;
+			}
 			if ( hcard != INVALID_HANDLE_VALUE ) 
 		    {	
 				/* Close Board */
 				PMDK.pmdk_close(hcard);
 				hcard = INVALID_HANDLE_VALUE;
 		    }
-			// Cancel A Thread
-			if (PMDK_Run_Thread != null)
-			{
-				// Join after Abort makes sure the thread has ended before the reference is
-				// dropped, so no further textbox writes come from it.
-				PMDK_Run_Thread.Abort();
-				PMDK_Run_Thread.Join();
-				PMDK_Run_Thread = null;
-			}
 
 		}
 

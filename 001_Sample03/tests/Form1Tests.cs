@@ -21,9 +21,7 @@ public class Form1Tests : IDisposable
         WindowsFormsSynchronizationContext.AutoInstall = false;
     }
 
-    // Switches the card's interrupt off and lets the worker thread finish its last update: it
-    // writes the boxes from its own thread, and Mono's drawing is not safe against this thread
-    // drawing at the same time.
+    // Switches the card's interrupt off and lets the worker thread finish its last update.
     void Quiet()
     {
         PMDK.pmdk_cpld_offset_write(Card, 0x16, 0);
@@ -43,13 +41,20 @@ public class Form1Tests : IDisposable
         if (form != null && !form.IsDisposed)
         {
             Quiet();
-            form.Close();
+            CloseForm();
         }
         // Finalizers free drawing objects; under Mono they must not run while the next test draws.
         GC.Collect();
         GC.WaitForPendingFinalizers();
         Environment.SetEnvironmentVariable("PMDK_CARD_ID", null);
         Environment.SetEnvironmentVariable("PMDK_PLD_VERSION", null);
+    }
+
+    // Closes the form; a Close that hangs ends the test run instead of blocking it.
+    void CloseForm()
+    {
+        using (new System.Threading.Timer(_ => Environment.FailFast("Form1 did not close"), null, 5000, Timeout.Infinite))
+            form.Close();
     }
 
     Control Find(string name) { return form.Controls.Find(name, true)[0]; }
@@ -59,11 +64,14 @@ public class Form1Tests : IDisposable
     ushort Word(uint offset) { ushort v; PMDK.pmdk_dpram_offset_read(Card, offset, out v); return v; }
     uint Dword(uint offset) { uint v; PMDK.pmdk_dpram_offset_read_U32(Card, offset, out v); return v; }
 
-    // Waits until the box shows the wanted text or five seconds pass.
+    // Handles the form's messages until the box shows the wanted text or five seconds pass.
     bool Until(string name, Func<string, bool> wanted)
     {
         for (var end = DateTime.Now.AddSeconds(5); DateTime.Now < end; Thread.Sleep(20))
+        {
+            Application.DoEvents();
             if (wanted(Find(name).Text)) return true;
+        }
         return false;
     }
 
@@ -228,11 +236,13 @@ public class Form1Tests : IDisposable
         var count = Find("txtIntCount");
         var first = count.Text;
         var card = Card;
-        // Closes right after an interrupt, so the worker is not drawing meanwhile.
+        // Closes right after an interrupt: the worker waits again, and once Close switches the
+        // interrupt off no event comes to wake it.
         Assert.True(Until("txtIntCount", t => t != first));
-        form.Close();
+        CloseForm();
         var seen = count.Text;
         Thread.Sleep(400);
+        Application.DoEvents();
         Assert.Equal(seen, count.Text);
         ushort irq;
         Assert.Equal(-3, PMDK.pmdk_cpld_offset_read(card, 0x16, out irq));

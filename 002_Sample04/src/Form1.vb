@@ -240,8 +240,9 @@ Public Structure _DA
         Dim ulRet As UInt32
         ' m_stop is tested only after a wait returns.
         Do Until m_stop <> 0
-            ' wait until timeout or event is singled
-            ulRet = WaitForSingleObject(phEvent, INFINITE)
+            ' wait until timeout or event is singled; the 100 ms timeout lets m_stop be tested
+            ' even when no event comes
+            ulRet = WaitForSingleObject(phEvent, 100)
 
             ' Any other wait result skips the update and waits again.
             If ulRet = WAIT_OBJECT_0 Then
@@ -251,8 +252,11 @@ Public Structure _DA
                 counter = counter + 1
                 strcount = counter.ToString
                 strcode = String.Format("0x{0:X4}", value16)
-                txtIntCount.Text = strcount
-                txtIntCode.Text = strcode
+                ' The boxes belong to the UI thread, so they are written there.
+                Me.BeginInvoke(New MethodInvoker(Sub()
+                    txtIntCount.Text = strcount
+                    txtIntCode.Text = strcode
+                End Sub))
 
                 Select Case value16
                     Case Message_TIMER_UPDATE
@@ -287,44 +291,46 @@ Public Structure _DA
             m_lp(i) = datain.I32_data
         Next
 
-        Dim strLP0 As String
+        Me.BeginInvoke(New MethodInvoker(Sub()
+            Dim strLP0 As String
 
-        strLP0 = m_lp(0).ToString
-        txtLP0.Text = strLP0
-        Dim strLP1 As String
-        strLP1 = m_lp(1).ToString
-        txtLP1.Text = strLP1
-        Dim strLP2 As String
-        strLP2 = m_lp(2).ToString
-        txtLP2.Text = strLP2
-        Dim strLP3 As String
-        strLP3 = m_lp(3).ToString
-        txtLP3.Text = strLP3
-        Dim strLP4 As String
-        strLP4 = m_lp(4).ToString
-        txtLP4.Text = strLP4
-        Dim strLP5 As String
-        strLP5 = m_lp(5).ToString
-        txtLP5.Text = strLP5
+            strLP0 = m_lp(0).ToString
+            txtLP0.Text = strLP0
+            Dim strLP1 As String
+            strLP1 = m_lp(1).ToString
+            txtLP1.Text = strLP1
+            Dim strLP2 As String
+            strLP2 = m_lp(2).ToString
+            txtLP2.Text = strLP2
+            Dim strLP3 As String
+            strLP3 = m_lp(3).ToString
+            txtLP3.Text = strLP3
+            Dim strLP4 As String
+            strLP4 = m_lp(4).ToString
+            txtLP4.Text = strLP4
+            Dim strLP5 As String
+            strLP5 = m_lp(5).ToString
+            txtLP5.Text = strLP5
 
-        Dim strEP0 As String
-        strEP0 = m_ep(0).ToString
-        txtEP0.Text = strEP0
-        Dim strEP1 As String
-        strEP1 = m_ep(1).ToString
-        txtEP1.Text = strEP1
-        Dim strEP2 As String
-        strEP2 = m_ep(2).ToString
-        txtEP2.Text = strEP2
-        Dim strEP3 As String
-        strEP3 = m_ep(3).ToString
-        txtEP3.Text = strEP3
-        Dim strEP4 As String
-        strEP4 = m_ep(4).ToString
-        txtEP4.Text = strEP4
-        Dim strEP5 As String
-        strEP5 = m_ep(5).ToString
-        txtEP5.Text = strEP5
+            Dim strEP0 As String
+            strEP0 = m_ep(0).ToString
+            txtEP0.Text = strEP0
+            Dim strEP1 As String
+            strEP1 = m_ep(1).ToString
+            txtEP1.Text = strEP1
+            Dim strEP2 As String
+            strEP2 = m_ep(2).ToString
+            txtEP2.Text = strEP2
+            Dim strEP3 As String
+            strEP3 = m_ep(3).ToString
+            txtEP3.Text = strEP3
+            Dim strEP4 As String
+            strEP4 = m_ep(4).ToString
+            txtEP4.Text = strEP4
+            Dim strEP5 As String
+            strEP5 = m_ep(5).ToString
+            txtEP5.Text = strEP5
+        End Sub))
 
     End Sub
 
@@ -346,14 +352,15 @@ Public Structure _DA
         PMDK.pmdk_cpld_offset_write(hcard, 22, 0)
         m_stop = 1
 
-        If (hcard <> INVALID_HANDLE_VALUE) Then
-            PMDK.pmdk_close(hcard)
-            hcard = INVALID_HANDLE_VALUE
-        End If
+        ' The worker has ended before the card is closed.
         If (PMDK_Run_Thread IsNot Nothing) Then
             PMDK_Run_Thread.Abort()
             PMDK_Run_Thread.Join()
             PMDK_Run_Thread = Nothing
+        End If
+        If (hcard <> INVALID_HANDLE_VALUE) Then
+            PMDK.pmdk_close(hcard)
+            hcard = INVALID_HANDLE_VALUE
         End If
 
     End Sub

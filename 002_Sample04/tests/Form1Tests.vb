@@ -13,9 +13,7 @@ Public Class Form1Tests
         WindowsFormsSynchronizationContext.AutoInstall = False
     End Sub
 
-    ' Switches the card's interrupt off and lets the worker thread finish its last update: it
-    ' writes the boxes from its own thread, and Mono's drawing is not safe against this thread
-    ' drawing at the same time.
+    ' Switches the card's interrupt off and lets the worker thread finish its last update.
     Private Sub Quiet()
         PMDK.pmdk_cpld_offset_write(Card, &H16, 0)
         Thread.Sleep(300)
@@ -31,13 +29,20 @@ Public Class Form1Tests
     Public Sub Dispose() Implements IDisposable.Dispose
         If form IsNot Nothing AndAlso Not form.IsDisposed Then
             Quiet()
-            form.Close()
+            CloseForm()
         End If
         ' Finalizers free drawing objects; under Mono they must not run while the next test draws.
         GC.Collect()
         GC.WaitForPendingFinalizers()
         Environment.SetEnvironmentVariable("PMDK_CARD_ID", Nothing)
         Environment.SetEnvironmentVariable("PMDK_PLD_VERSION", Nothing)
+    End Sub
+
+    ' Closes the form; a Close that hangs ends the test run instead of blocking it.
+    Private Sub CloseForm()
+        Using New System.Threading.Timer(Sub(state) Environment.FailFast("Form1 did not close"), Nothing, 5000, Timeout.Infinite)
+            form.Close()
+        End Using
     End Sub
 
     Private Function Find(name As String) As Control
@@ -70,10 +75,11 @@ Public Class Form1Tests
         Return v
     End Function
 
-    ' Waits until the box shows the wanted text or five seconds pass.
+    ' Handles the form's messages until the box shows the wanted text or five seconds pass.
     Private Function Until(name As String, wanted As Func(Of String, Boolean)) As Boolean
         Dim finish = DateTime.Now.AddSeconds(5)
         While DateTime.Now < finish
+            Application.DoEvents()
             If wanted(Find(name).Text) Then Return True
             Thread.Sleep(20)
         End While
@@ -234,11 +240,13 @@ Public Class Form1Tests
         Dim count = Find("txtIntCount")
         Dim first = count.Text
         Dim cardHandle = Card
-        ' Closes right after an interrupt, so the worker is not drawing meanwhile.
+        ' Closes right after an interrupt: the worker waits again, and once Close switches the
+        ' interrupt off no event comes to wake it.
         Assert.True(Until("txtIntCount", Function(t) t <> first))
-        form.Close()
+        CloseForm()
         Dim seen = count.Text
         Thread.Sleep(400)
+        Application.DoEvents()
         Assert.Equal(seen, count.Text)
         Dim irq As UShort
         Assert.Equal(-3S, PMDK.pmdk_cpld_offset_read(cardHandle, &H16, irq))
