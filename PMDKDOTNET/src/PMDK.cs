@@ -54,14 +54,14 @@ namespace PMDKDOTNET
 
         public static byte[] AnsiString([In]string str)
         {
-            Encoding utf8 = Encoding.ASCII;
+            Encoding ascii = Encoding.ASCII;
             Encoding unicode = Encoding.Unicode;
 
             // A null str throws ArgumentNullException here.
             byte[] unicodeBytes = unicode.GetBytes(str);
             // The ASCII encoder replaces any character above 0x7F with '?', so non-ASCII text does
             // not reach the card intact.
-            byte[] asciiBytes = Encoding.Convert(unicode, utf8, unicodeBytes);
+            byte[] asciiBytes = Encoding.Convert(unicode, ascii, unicodeBytes);
             // The extra byte stays zero, so the native side gets a null-terminated string; "AB"
             // becomes 41 42 00, three bytes.
             byte[] ReturnVal = new byte[asciiBytes.Length+1];
@@ -71,11 +71,11 @@ namespace PMDKDOTNET
 
         public static string WideString(byte[] CharStr)
         {
-            Encoding utf8 =  Encoding.ASCII;
+            Encoding ascii = Encoding.ASCII;
             // Bytes above 0x7F decode as '?'. A null array throws here, and an empty array gives
             // an empty string.
-            char[] chars = new char[utf8.GetCharCount(CharStr, 0, CharStr.Length)];
-            utf8.GetChars(CharStr, 0, CharStr.Length, chars, 0);
+            char[] chars = new char[ascii.GetCharCount(CharStr, 0, CharStr.Length)];
+            ascii.GetChars(CharStr, 0, CharStr.Length, chars, 0);
             string s = new string(chars);
             // This removes every NUL, not just the terminator, so text after the first NUL in the
             // buffer is joined onto the text before it.
