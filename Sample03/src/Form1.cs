@@ -1045,10 +1045,8 @@ namespace Sample03
 			uint cmdcode = CMD_CLEAR_POSITION;
 			uint write16 = 0x5A5A;
 			uint write32 = 0x5A5A5A5A;
-			uint [] Rdata = new uint [16];
 			// The array starts zeroed, so all sixteen write boxes start as "0x0000".
-			uint [] dpram16 = Rdata;
-			string [] Entry_read16 = new String[16];
+			uint [] dpram16 = new uint [16];
 			m_DA0 = 0.0f;
 			m_DA1 = 0.0f;
 			m_DA2 = 0.0f;
@@ -1061,46 +1059,26 @@ namespace Sample03
 			txtDA3.Text = m_DA3.ToString();
 			txtDA4.Text = m_DA4.ToString();
 			txtDA5.Text = m_DA5.ToString();
-			string offset_str = string.Format("0x{0:X3}", offset);
-			string cmdcode_str = string.Format("0x{0:X4}", cmdcode);
-			string write16_str = string.Format("0x{0:X4}", write16);
-			string write32_str = string.Format("0x{0:X8}", write32);
-			Entry_read16[0] = string.Format("0x{0:X4}", dpram16[0]);
-			Entry_read16[1] = string.Format("0x{0:X4}", dpram16[1]);
-			Entry_read16[2] = string.Format("0x{0:X4}", dpram16[2]);
-			Entry_read16[3] = string.Format("0x{0:X4}", dpram16[3]);
-			Entry_read16[4] = string.Format("0x{0:X4}", dpram16[4]);
-			Entry_read16[5] = string.Format("0x{0:X4}", dpram16[5]);
-			Entry_read16[6] = string.Format("0x{0:X4}", dpram16[6]);
-			Entry_read16[7] = string.Format("0x{0:X4}", dpram16[7]);
-			Entry_read16[8] = string.Format("0x{0:X4}", dpram16[8]);
-			Entry_read16[9] = string.Format("0x{0:X4}", dpram16[9]);
-			Entry_read16[10] = string.Format("0x{0:X4}", dpram16[10]);
-			Entry_read16[11] = string.Format("0x{0:X4}", dpram16[11]);
-			Entry_read16[12] = string.Format("0x{0:X4}", dpram16[12]);
-			Entry_read16[13] = string.Format("0x{0:X4}", dpram16[13]);
-			Entry_read16[14] = string.Format("0x{0:X4}", dpram16[14]);
-			Entry_read16[15] = string.Format("0x{0:X4}", dpram16[15]);
-			txtOffset.Text = offset_str;
-			txtcmdcode.Text = cmdcode_str;
-			txtWrite16.Text = write16_str;
-			txtWrite32.Text = write32_str;
-			txtW1.Text = Entry_read16[0];
-			txtW2.Text = Entry_read16[1];
-			txtW3.Text = Entry_read16[2];
-			txtW4.Text = Entry_read16[3];
-			txtW5.Text = Entry_read16[4];
-			txtW6.Text = Entry_read16[5];
-			txtW7.Text = Entry_read16[6];
-			txtW8.Text = Entry_read16[7];
-			txtW9.Text = Entry_read16[8];
-			txtW10.Text = Entry_read16[9];
-			txtW11.Text = Entry_read16[10];
-			txtW12.Text = Entry_read16[11];
-			txtW13.Text = Entry_read16[12];
-			txtW14.Text = Entry_read16[13];
-			txtW15.Text = Entry_read16[14];
-			txtW16.Text = Entry_read16[15];
+			txtOffset.Text = string.Format("0x{0:X3}", offset);
+			txtcmdcode.Text = string.Format("0x{0:X4}", cmdcode);
+			txtWrite16.Text = string.Format("0x{0:X4}", write16);
+			txtWrite32.Text = string.Format("0x{0:X8}", write32);
+			txtW1.Text = string.Format("0x{0:X4}", dpram16[0]);
+			txtW2.Text = string.Format("0x{0:X4}", dpram16[1]);
+			txtW3.Text = string.Format("0x{0:X4}", dpram16[2]);
+			txtW4.Text = string.Format("0x{0:X4}", dpram16[3]);
+			txtW5.Text = string.Format("0x{0:X4}", dpram16[4]);
+			txtW6.Text = string.Format("0x{0:X4}", dpram16[5]);
+			txtW7.Text = string.Format("0x{0:X4}", dpram16[6]);
+			txtW8.Text = string.Format("0x{0:X4}", dpram16[7]);
+			txtW9.Text = string.Format("0x{0:X4}", dpram16[8]);
+			txtW10.Text = string.Format("0x{0:X4}", dpram16[9]);
+			txtW11.Text = string.Format("0x{0:X4}", dpram16[10]);
+			txtW12.Text = string.Format("0x{0:X4}", dpram16[11]);
+			txtW13.Text = string.Format("0x{0:X4}", dpram16[12]);
+			txtW14.Text = string.Format("0x{0:X4}", dpram16[13]);
+			txtW15.Text = string.Format("0x{0:X4}", dpram16[14]);
+			txtW16.Text = string.Format("0x{0:X4}", dpram16[15]);
 
 			// Tries card IDs 0..15 and keeps the first that opens. If none opens, ret holds the
 			// error from ID 15.
@@ -1121,8 +1099,7 @@ namespace Sample03
 				PMDK.pmdk_cpld_version_read(hcard, out PLDVersion);
 				// The low nibble is the minor number and the remaining bits are the major number,
 				// so 0x23 shows "2.3" and 0x123 shows "18.3".
-				string strVersion = string.Format("{0}.{1}", PLDVersion >> 4, PLDVersion & 0x0F);
-				txtpldversion.Text = strVersion;
+				txtpldversion.Text = string.Format("{0}.{1}", PLDVersion >> 4, PLDVersion & 0x0F);
 
 				// Create a new thread for running PMDK_Run method.
 				PMDK_Run_Thread = new Thread(new ThreadStart(PMDK_Run));
@@ -1152,9 +1129,8 @@ namespace Sample03
 				// Waits at most 100 ms, so m_stop is checked even when no event arrives.
 				UInt32 ret = WaitForSingleObject(phEvent, 100);
 
-				// Zero is WAIT_OBJECT_0. Any other result skips this pass and the loop waits
-				// again.
-				if (ret == 0)
+				// A timeout or any other result skips this pass and the loop waits again.
+				if (ret == WAIT_OBJECT_0)
 				{
 					PMDK.pmdk_int_code_get(hcard, out data16);
 
@@ -1206,31 +1182,19 @@ namespace Sample03
 			}
 
 			BeginInvoke((MethodInvoker)delegate {
-				string LP0 = LP[0].ToString();
-				txtLP0.Text = LP0;
-				string LP1 = LP[1].ToString();
-				txtLP1.Text = LP1;
-				string LP2 = LP[2].ToString();
-				txtLP2.Text = LP2;
-				string LP3 = LP[3].ToString();
-				txtLP3.Text = LP3;
-				string LP4 = LP[4].ToString();
-				txtLP4.Text = LP4;
-				string LP5 = LP[5].ToString();
-				txtLP5.Text = LP5;
+				txtLP0.Text = LP[0].ToString();
+				txtLP1.Text = LP[1].ToString();
+				txtLP2.Text = LP[2].ToString();
+				txtLP3.Text = LP[3].ToString();
+				txtLP4.Text = LP[4].ToString();
+				txtLP5.Text = LP[5].ToString();
 
-				string EP0 = EP[0].ToString();
-				txtEP0.Text = EP0;
-				string EP1 = EP[1].ToString();
-				txtEP1.Text = EP1;
-				string EP2 = EP[2].ToString();
-				txtEP2.Text = EP2;
-				string EP3 = EP[3].ToString();
-				txtEP3.Text = EP3;
-				string EP4 = EP[4].ToString();
-				txtEP4.Text = EP4;
-				string EP5 = EP[5].ToString();
-				txtEP5.Text = EP5;
+				txtEP0.Text = EP[0].ToString();
+				txtEP1.Text = EP[1].ToString();
+				txtEP2.Text = EP[2].ToString();
+				txtEP3.Text = EP[3].ToString();
+				txtEP4.Text = EP[4].ToString();
+				txtEP5.Text = EP[5].ToString();
 			});
 		}
 		private void Form1_Close(object sender, FormClosedEventArgs e)
@@ -1330,8 +1294,7 @@ namespace Sample03
 			else if (hcard != INVALID_HANDLE_VALUE)
 			{
 				PMDK.pmdk_dpram_offset_read(hcard, ofs, out r16);
-				string r16_str = string.Format("0x{0:X4}", r16);
-				txtRead16.Text = r16_str;
+				txtRead16.Text = string.Format("0x{0:X4}", r16);
 			}
         }
 
@@ -1361,8 +1324,7 @@ namespace Sample03
 			else if (hcard != INVALID_HANDLE_VALUE)
 			{
 				PMDK.pmdk_dpram_offset_read_U32(hcard, ofs, out r32);
-				string r32_str = string.Format("0x{0:X8}", r32);
-				txtRead32.Text = r32_str;
+				txtRead32.Text = string.Format("0x{0:X8}", r32);
 			}
         }
 
@@ -1403,8 +1365,7 @@ namespace Sample03
         private void btnEntryRead_Click(object sender, EventArgs e)
         {
 			UInt16[] entry_read16 = new UInt16[16];
-			uint i,ofs;
-			string[] Write16 = new String[16];
+			uint ofs;
 			ofs = Convert.ToUInt32(txtOffset.Text,16);
 			if ((ofs & 0x1F) != 0)
 				MessageBox.Show("Only the quad offset is valid.");
@@ -1413,38 +1374,22 @@ namespace Sample03
 				// Reads 16 words starting at ofs. Box R1 shows the word at ofs and R16 the word at
 				// ofs + 0x1E.
 				PMDK.pmdk_dpram_entry_read(hcard, ofs, 16, entry_read16);
-				Write16[0] = string.Format("0x{0:X4}", entry_read16[0]);
-				txtR1.Text = Write16[0];
-				Write16[1] = string.Format("0x{0:X4}", entry_read16[1]);
-				txtR2.Text = Write16[1];
-				Write16[2] = string.Format("0x{0:X4}", entry_read16[2]);
-				txtR3.Text = Write16[2];
-				Write16[3] = string.Format("0x{0:X4}", entry_read16[3]);
-				txtR4.Text = Write16[3];
-				Write16[4] = string.Format("0x{0:X4}", entry_read16[4]);
-				txtR5.Text = Write16[4];
-				Write16[5] = string.Format("0x{0:X4}", entry_read16[5]);
-				txtR6.Text = Write16[5];
-				Write16[6] = string.Format("0x{0:X4}", entry_read16[6]);
-				txtR7.Text = Write16[6];
-				Write16[7] = string.Format("0x{0:X4}", entry_read16[7]);
-				txtR8.Text = Write16[7];
-				Write16[8] = string.Format("0x{0:X4}", entry_read16[8]);
-				txtR9.Text = Write16[8];
-				Write16[9] = string.Format("0x{0:X4}", entry_read16[9]);
-				txtR10.Text = Write16[9];
-				Write16[10] = string.Format("0x{0:X4}", entry_read16[10]);
-				txtR11.Text = Write16[10];
-				Write16[11] = string.Format("0x{0:X4}", entry_read16[11]);
-				txtR12.Text = Write16[11];
-				Write16[12] = string.Format("0x{0:X4}", entry_read16[12]);
-				txtR13.Text = Write16[12];
-				Write16[13] = string.Format("0x{0:X4}", entry_read16[13]);
-				txtR14.Text = Write16[13];
-				Write16[14] = string.Format("0x{0:X4}", entry_read16[14]);
-				txtR15.Text = Write16[14];
-				Write16[15] = string.Format("0x{0:X4}", entry_read16[15]);
-				txtR16.Text = Write16[15];
+				txtR1.Text = string.Format("0x{0:X4}", entry_read16[0]);
+				txtR2.Text = string.Format("0x{0:X4}", entry_read16[1]);
+				txtR3.Text = string.Format("0x{0:X4}", entry_read16[2]);
+				txtR4.Text = string.Format("0x{0:X4}", entry_read16[3]);
+				txtR5.Text = string.Format("0x{0:X4}", entry_read16[4]);
+				txtR6.Text = string.Format("0x{0:X4}", entry_read16[5]);
+				txtR7.Text = string.Format("0x{0:X4}", entry_read16[6]);
+				txtR8.Text = string.Format("0x{0:X4}", entry_read16[7]);
+				txtR9.Text = string.Format("0x{0:X4}", entry_read16[8]);
+				txtR10.Text = string.Format("0x{0:X4}", entry_read16[9]);
+				txtR11.Text = string.Format("0x{0:X4}", entry_read16[10]);
+				txtR12.Text = string.Format("0x{0:X4}", entry_read16[11]);
+				txtR13.Text = string.Format("0x{0:X4}", entry_read16[12]);
+				txtR14.Text = string.Format("0x{0:X4}", entry_read16[13]);
+				txtR15.Text = string.Format("0x{0:X4}", entry_read16[14]);
+				txtR16.Text = string.Format("0x{0:X4}", entry_read16[15]);
 			}
         }
     }
