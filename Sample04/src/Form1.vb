@@ -112,29 +112,23 @@ Public Structure _DA
         Dim value16 As UInt32 = &H5A5A
         Dim cmdcode As UInt32 = CMD_CLEAR_POSITION
         Dim value32 As UInt32 = &H5A5A5A5AUI
-        Dim da(15) As UInt32
-        da(0) = 0
-        da(1) = 0
-        da(2) = 0
-        da(3) = 0
-        da(4) = 0
-        da(5) = 0
-        da(6) = 0
-        da(7) = 0
-        da(8) = 0
-        da(9) = 0
-        da(10) = 0
-        da(11) = 0
-        da(12) = 0
-        da(13) = 0
-        da(14) = 0
-        da(15) = 0
-
-        Dim strOffset As String
-        Dim strCmd As String
-        Dim str16 As String
-        Dim str32 As String
-        Dim strW(16) As String
+        Dim dpram16(15) As UInt32
+        dpram16(0) = 0
+        dpram16(1) = 0
+        dpram16(2) = 0
+        dpram16(3) = 0
+        dpram16(4) = 0
+        dpram16(5) = 0
+        dpram16(6) = 0
+        dpram16(7) = 0
+        dpram16(8) = 0
+        dpram16(9) = 0
+        dpram16(10) = 0
+        dpram16(11) = 0
+        dpram16(12) = 0
+        dpram16(13) = 0
+        dpram16(14) = 0
+        dpram16(15) = 0
 
         ' PMDK_Run sets text boxes from its own thread. Without this line, a debug run throws
         ' InvalidOperationException on the first such update.
@@ -155,51 +149,28 @@ Public Structure _DA
         txtDA5.Text = m_DA5.ToString
 
         ' Three hex digits cover the offset range 0x000 to 0x7FF.
-        strOffset = String.Format("0x{0:X3}", offset)
-        strCmd = String.Format("0x{0:X4}", cmdcode)
-        str16 = String.Format("0x{0:X4}", value16)
-        str32 = String.Format("0x{0:X8}", value32)
+        txtOffset.Text = String.Format("0x{0:X3}", offset)
+        txtcmdcode.Text = String.Format("0x{0:X4}", cmdcode)
+        txtWrite16.Text = String.Format("0x{0:X4}", value16)
+        txtWrite32.Text = String.Format("0x{0:X8}", value32)
 
-        strW(0) = String.Format("0x{0:X4}", da(0))
-        strW(1) = String.Format("0x{0:X4}", da(1))
-        strW(2) = String.Format("0x{0:X4}", da(2))
-        strW(3) = String.Format("0x{0:X4}", da(3))
-        strW(4) = String.Format("0x{0:X4}", da(4))
-        strW(5) = String.Format("0x{0:X4}", da(5))
-        strW(6) = String.Format("0x{0:X4}", da(6))
-        strW(7) = String.Format("0x{0:X4}", da(7))
-        strW(8) = String.Format("0x{0:X4}", da(8))
-        strW(9) = String.Format("0x{0:X4}", da(9))
-        strW(10) = String.Format("0x{0:X4}", da(10))
-        strW(11) = String.Format("0x{0:X4}", da(11))
-        strW(12) = String.Format("0x{0:X4}", da(12))
-        strW(13) = String.Format("0x{0:X4}", da(13))
-        strW(14) = String.Format("0x{0:X4}", da(14))
-        strW(15) = String.Format("0x{0:X4}", da(15))
+        txtW1.Text = String.Format("0x{0:X4}", dpram16(0))
+        txtW2.Text = String.Format("0x{0:X4}", dpram16(1))
+        txtW3.Text = String.Format("0x{0:X4}", dpram16(2))
+        txtW4.Text = String.Format("0x{0:X4}", dpram16(3))
+        txtW5.Text = String.Format("0x{0:X4}", dpram16(4))
+        txtW6.Text = String.Format("0x{0:X4}", dpram16(5))
+        txtW7.Text = String.Format("0x{0:X4}", dpram16(6))
+        txtW8.Text = String.Format("0x{0:X4}", dpram16(7))
+        txtW9.Text = String.Format("0x{0:X4}", dpram16(8))
+        txtW10.Text = String.Format("0x{0:X4}", dpram16(9))
+        txtW11.Text = String.Format("0x{0:X4}", dpram16(10))
+        txtW12.Text = String.Format("0x{0:X4}", dpram16(11))
+        txtW13.Text = String.Format("0x{0:X4}", dpram16(12))
+        txtW14.Text = String.Format("0x{0:X4}", dpram16(13))
+        txtW15.Text = String.Format("0x{0:X4}", dpram16(14))
+        txtW16.Text = String.Format("0x{0:X4}", dpram16(15))
 
-        txtOffset.Text = strOffset
-        txtcmdcode.Text = strCmd
-        txtWrite16.Text = str16
-        txtWrite32.Text = str32
-
-        txtW1.Text = strW(0)
-        txtW2.Text = strW(1)
-        txtW3.Text = strW(2)
-        txtW4.Text = strW(3)
-        txtW5.Text = strW(4)
-        txtW6.Text = strW(5)
-        txtW7.Text = strW(6)
-        txtW8.Text = strW(7)
-        txtW9.Text = strW(8)
-        txtW10.Text = strW(9)
-        txtW11.Text = strW(10)
-        txtW12.Text = strW(11)
-        txtW13.Text = strW(12)
-        txtW14.Text = strW(13)
-        txtW15.Text = strW(14)
-        txtW16.Text = strW(15)
-
-        Dim strver As String
         Dim valver As UInt16
 
 
@@ -217,14 +188,13 @@ Public Structure _DA
             PMDK.pmdk_cpld_version_read(hcard, valver)
             ' The upper bits become the major number and the low 4 bits the minor number. For
             ' example, &H23 shows as "2.3".
-            strver = String.Format("{0}.{1}", valver >> 4, valver And &HFUS)
-            txtpldversion.Text = strver
+            txtpldversion.Text = String.Format("{0}.{1}", valver >> 4, valver And &HFUS)
             PMDK_Run_Thread = New System.Threading.Thread(AddressOf PMDK_Run)
             PMDK_Run_Thread.Start()
             m_stop = 0
             If (PMDK_Run_Thread IsNot Nothing) Then
                 ' Close writes 0 back to the same register 22.
-                PMDK.pmdk_cpld_offset_write(hcard, 22, CUShort(&H81))
+                PMDK.pmdk_cpld_offset_write(hcard, 22, &H81)
             End If
         End If
     End Sub
@@ -240,7 +210,7 @@ Public Structure _DA
         Dim ulRet As UInt32
         ' m_stop is tested only after a wait returns.
         Do Until m_stop <> 0
-            ' wait until timeout or event is singled; the 100 ms timeout lets m_stop be tested
+            ' wait until timeout or event is signalled; the 100 ms timeout lets m_stop be tested
             ' even when no event comes
             ulRet = WaitForSingleObject(phEvent, 100)
 
@@ -292,44 +262,19 @@ Public Structure _DA
         Next
 
         Me.BeginInvoke(New MethodInvoker(Sub()
-            Dim strLP0 As String
+            txtLP0.Text = m_lp(0).ToString
+            txtLP1.Text = m_lp(1).ToString
+            txtLP2.Text = m_lp(2).ToString
+            txtLP3.Text = m_lp(3).ToString
+            txtLP4.Text = m_lp(4).ToString
+            txtLP5.Text = m_lp(5).ToString
 
-            strLP0 = m_lp(0).ToString
-            txtLP0.Text = strLP0
-            Dim strLP1 As String
-            strLP1 = m_lp(1).ToString
-            txtLP1.Text = strLP1
-            Dim strLP2 As String
-            strLP2 = m_lp(2).ToString
-            txtLP2.Text = strLP2
-            Dim strLP3 As String
-            strLP3 = m_lp(3).ToString
-            txtLP3.Text = strLP3
-            Dim strLP4 As String
-            strLP4 = m_lp(4).ToString
-            txtLP4.Text = strLP4
-            Dim strLP5 As String
-            strLP5 = m_lp(5).ToString
-            txtLP5.Text = strLP5
-
-            Dim strEP0 As String
-            strEP0 = m_ep(0).ToString
-            txtEP0.Text = strEP0
-            Dim strEP1 As String
-            strEP1 = m_ep(1).ToString
-            txtEP1.Text = strEP1
-            Dim strEP2 As String
-            strEP2 = m_ep(2).ToString
-            txtEP2.Text = strEP2
-            Dim strEP3 As String
-            strEP3 = m_ep(3).ToString
-            txtEP3.Text = strEP3
-            Dim strEP4 As String
-            strEP4 = m_ep(4).ToString
-            txtEP4.Text = strEP4
-            Dim strEP5 As String
-            strEP5 = m_ep(5).ToString
-            txtEP5.Text = strEP5
+            txtEP0.Text = m_ep(0).ToString
+            txtEP1.Text = m_ep(1).ToString
+            txtEP2.Text = m_ep(2).ToString
+            txtEP3.Text = m_ep(3).ToString
+            txtEP4.Text = m_ep(4).ToString
+            txtEP5.Text = m_ep(5).ToString
         End Sub))
 
     End Sub
@@ -369,10 +314,7 @@ Public Structure _DA
 #Region "Exec Command"
     Private Sub btnexecmd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnexecmd.Click
 
-        Dim strcmd As String
         Dim cmdcode As UInt32
-        Dim value32 As _DA
-        Dim offset As UInt32
         Dim erecord(6) As _DA
         Dim j As UInt32
 
@@ -433,7 +375,6 @@ Public Structure _DA
     End Sub
 
     Private Sub btnRead_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRead.Click
-        Dim strret As String
         Dim value16 As UInt16
         Dim offset As UInt32
         offset = Convert.ToUInt32(txtOffset.Text, 16)
@@ -447,8 +388,7 @@ Public Structure _DA
         End If
 
         PMDK.pmdk_dpram_offset_read(hcard, offset, value16)
-        strret = String.Format("0x{0:X4}", value16)
-        txtRead16.Text = strret
+        txtRead16.Text = String.Format("0x{0:X4}", value16)
 
     End Sub
 
@@ -473,7 +413,6 @@ Public Structure _DA
 
         Dim value32 As UInt32
         Dim offset As UInt32
-        Dim strret As String
         offset = Convert.ToUInt32(txtOffset.Text, 16)
         If (offset And &H1UI) <> 0 Then
             System.Windows.Forms.MessageBox.Show("Only the even offset is valid.")
@@ -483,13 +422,11 @@ Public Structure _DA
             Exit Sub
         End If
         PMDK.pmdk_dpram_offset_read_U32(hcard, offset, value32)
-        strret = String.Format("0x{0:X8}", value32)
-        txtRead32.Text = strret
+        txtRead32.Text = String.Format("0x{0:X8}", value32)
     End Sub
     'DPRAM 16 WORD Access
     Private Sub btnEntryWrite_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEntryWrite.Click
         Dim offset As UInt32
-        Dim i As UInt32
         Dim entry16(16) As UInt16
 
         offset = Convert.ToUInt32(txtOffset.Text, 16)
@@ -528,9 +465,7 @@ Public Structure _DA
 
     Private Sub btnEntryRead_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEntryRead.Click
         Dim offset As UInt32
-        Dim j As UInt32
         Dim rentry16(16) As UInt16
-        Dim str16(16) As String
 
         offset = Convert.ToUInt32(txtOffset.Text, 16)
         If (offset And &H1FUI) <> 0 Then
@@ -544,38 +479,22 @@ Public Structure _DA
 
         PMDK.pmdk_dpram_entry_read(hcard, offset, 16, rentry16)
 
-        str16(0) = String.Format("0x{0:X4}", rentry16(0))
-        txtR1.Text = str16(0)
-        str16(1) = String.Format("0x{0:X4}", rentry16(1))
-        txtR2.Text = str16(1)
-        str16(2) = String.Format("0x{0:X4}", rentry16(2))
-        txtR3.Text = str16(2)
-        str16(3) = String.Format("0x{0:X4}", rentry16(3))
-        txtR4.Text = str16(3)
-        str16(4) = String.Format("0x{0:X4}", rentry16(4))
-        txtR5.Text = str16(4)
-        str16(5) = String.Format("0x{0:X4}", rentry16(5))
-        txtR6.Text = str16(5)
-        str16(6) = String.Format("0x{0:X4}", rentry16(6))
-        txtR7.Text = str16(6)
-        str16(7) = String.Format("0x{0:X4}", rentry16(7))
-        txtR8.Text = str16(7)
-        str16(8) = String.Format("0x{0:X4}", rentry16(8))
-        txtR9.Text = str16(8)
-        str16(9) = String.Format("0x{0:X4}", rentry16(9))
-        txtR10.Text = str16(9)
-        str16(10) = String.Format("0x{0:X4}", rentry16(10))
-        txtR11.Text = str16(10)
-        str16(11) = String.Format("0x{0:X4}", rentry16(11))
-        txtR12.Text = str16(11)
-        str16(12) = String.Format("0x{0:X4}", rentry16(12))
-        txtR13.Text = str16(12)
-        str16(13) = String.Format("0x{0:X4}", rentry16(13))
-        txtR14.Text = str16(13)
-        str16(14) = String.Format("0x{0:X4}", rentry16(14))
-        txtR15.Text = str16(14)
-        str16(15) = String.Format("0x{0:X4}", rentry16(15))
-        txtR16.Text = str16(15)
+        txtR1.Text = String.Format("0x{0:X4}", rentry16(0))
+        txtR2.Text = String.Format("0x{0:X4}", rentry16(1))
+        txtR3.Text = String.Format("0x{0:X4}", rentry16(2))
+        txtR4.Text = String.Format("0x{0:X4}", rentry16(3))
+        txtR5.Text = String.Format("0x{0:X4}", rentry16(4))
+        txtR6.Text = String.Format("0x{0:X4}", rentry16(5))
+        txtR7.Text = String.Format("0x{0:X4}", rentry16(6))
+        txtR8.Text = String.Format("0x{0:X4}", rentry16(7))
+        txtR9.Text = String.Format("0x{0:X4}", rentry16(8))
+        txtR10.Text = String.Format("0x{0:X4}", rentry16(9))
+        txtR11.Text = String.Format("0x{0:X4}", rentry16(10))
+        txtR12.Text = String.Format("0x{0:X4}", rentry16(11))
+        txtR13.Text = String.Format("0x{0:X4}", rentry16(12))
+        txtR14.Text = String.Format("0x{0:X4}", rentry16(13))
+        txtR15.Text = String.Format("0x{0:X4}", rentry16(14))
+        txtR16.Text = String.Format("0x{0:X4}", rentry16(15))
 
     End Sub
 #End Region
