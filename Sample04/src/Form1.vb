@@ -112,23 +112,23 @@ Public Structure _DA
         Dim value16 As UInt32 = &H5A5A
         Dim cmdcode As UInt32 = CMD_CLEAR_POSITION
         Dim value32 As UInt32 = &H5A5A5A5AUI
-        Dim dpram16(15) As UInt32
-        dpram16(0) = 0
-        dpram16(1) = 0
-        dpram16(2) = 0
-        dpram16(3) = 0
-        dpram16(4) = 0
-        dpram16(5) = 0
-        dpram16(6) = 0
-        dpram16(7) = 0
-        dpram16(8) = 0
-        dpram16(9) = 0
-        dpram16(10) = 0
-        dpram16(11) = 0
-        dpram16(12) = 0
-        dpram16(13) = 0
-        dpram16(14) = 0
-        dpram16(15) = 0
+        Dim da(15) As UInt32
+        da(0) = 0
+        da(1) = 0
+        da(2) = 0
+        da(3) = 0
+        da(4) = 0
+        da(5) = 0
+        da(6) = 0
+        da(7) = 0
+        da(8) = 0
+        da(9) = 0
+        da(10) = 0
+        da(11) = 0
+        da(12) = 0
+        da(13) = 0
+        da(14) = 0
+        da(15) = 0
 
         ' PMDK_Run sets text boxes from its own thread. Without this line, a debug run throws
         ' InvalidOperationException on the first such update.
@@ -154,22 +154,22 @@ Public Structure _DA
         txtWrite16.Text = String.Format("0x{0:X4}", value16)
         txtWrite32.Text = String.Format("0x{0:X8}", value32)
 
-        txtW1.Text = String.Format("0x{0:X4}", dpram16(0))
-        txtW2.Text = String.Format("0x{0:X4}", dpram16(1))
-        txtW3.Text = String.Format("0x{0:X4}", dpram16(2))
-        txtW4.Text = String.Format("0x{0:X4}", dpram16(3))
-        txtW5.Text = String.Format("0x{0:X4}", dpram16(4))
-        txtW6.Text = String.Format("0x{0:X4}", dpram16(5))
-        txtW7.Text = String.Format("0x{0:X4}", dpram16(6))
-        txtW8.Text = String.Format("0x{0:X4}", dpram16(7))
-        txtW9.Text = String.Format("0x{0:X4}", dpram16(8))
-        txtW10.Text = String.Format("0x{0:X4}", dpram16(9))
-        txtW11.Text = String.Format("0x{0:X4}", dpram16(10))
-        txtW12.Text = String.Format("0x{0:X4}", dpram16(11))
-        txtW13.Text = String.Format("0x{0:X4}", dpram16(12))
-        txtW14.Text = String.Format("0x{0:X4}", dpram16(13))
-        txtW15.Text = String.Format("0x{0:X4}", dpram16(14))
-        txtW16.Text = String.Format("0x{0:X4}", dpram16(15))
+        txtW1.Text = String.Format("0x{0:X4}", da(0))
+        txtW2.Text = String.Format("0x{0:X4}", da(1))
+        txtW3.Text = String.Format("0x{0:X4}", da(2))
+        txtW4.Text = String.Format("0x{0:X4}", da(3))
+        txtW5.Text = String.Format("0x{0:X4}", da(4))
+        txtW6.Text = String.Format("0x{0:X4}", da(5))
+        txtW7.Text = String.Format("0x{0:X4}", da(6))
+        txtW8.Text = String.Format("0x{0:X4}", da(7))
+        txtW9.Text = String.Format("0x{0:X4}", da(8))
+        txtW10.Text = String.Format("0x{0:X4}", da(9))
+        txtW11.Text = String.Format("0x{0:X4}", da(10))
+        txtW12.Text = String.Format("0x{0:X4}", da(11))
+        txtW13.Text = String.Format("0x{0:X4}", da(12))
+        txtW14.Text = String.Format("0x{0:X4}", da(13))
+        txtW15.Text = String.Format("0x{0:X4}", da(14))
+        txtW16.Text = String.Format("0x{0:X4}", da(15))
 
         Dim valver As UInt16
 
